@@ -135,8 +135,8 @@ Public Class Buttons
     MyBase.List.Add(New Button(sName, sImage, sAlternateText, sJavascript, sJSCall))
   End Sub
 
-  Public Function GetImageButtonHTML(ByVal oName As ButtonTypes, ByVal sImage As String, ByVal sID As String) As String
-    Return GetImageButtonHTML(CType(oName.ToString, Integer), sImage, sID)
+  Public Function GetImageButtonHTML(ByVal oName As ButtonTypes, ByVal sImage As String, ByVal sID As String, ByVal oBGColor As System.Drawing.Color) As String
+    Return GetImageButtonHTML(oName.ToString, sImage, sID, oBGColor)
   End Function
 
   ''' <summary>
