@@ -1,4 +1,4 @@
-''' <summary>Job 7: one button's HTML, adding buttons and changing their images.</summary>
+''' <summary>One button's HTML, adding buttons and changing their images.</summary>
 Public Class ButtonsTests
 
     Private oButtons As New Buttons

@@ -1,4 +1,4 @@
-''' <summary>Job 8: one list's HTML, its names and values, adding lists and filling the Class list.</summary>
+''' <summary>One list's HTML, its names and values, adding lists and filling the Class list.</summary>
 Public Class DropDownsTests
 
     Private oDropDowns As New DropDowns

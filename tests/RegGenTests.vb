@@ -1,4 +1,4 @@
-''' <summary>Job 10: the installer's encryption under the keys it ships with.</summary>
+''' <summary>The installer's encryption under the keys it ships with.</summary>
 Public Class RegGenTests
 
     <Fact>

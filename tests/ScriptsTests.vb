@@ -1,4 +1,4 @@
-''' <summary>Job 9: the scripts that the Date and Time lists hand the page, run in a JavaScript
+''' <summary>The scripts that the Date and Time lists hand the page, run in a JavaScript
 ''' engine at a fixed moment with a stand-in for the editor frame, paste the date or the time in
 ''' each format that the list offers.</summary>
 Public Class ScriptsTests

@@ -1,4 +1,4 @@
-''' <summary>Jobs 1 to 6: the toolbars a page renders, the scripts they collect, what is shown and
+''' <summary>The toolbars a page renders, the scripts they collect, what is shown and
 ''' what a page adds, through New Buttons, New DropDowns and New Toolbars as a page joins them.</summary>
 Public Class ToolbarsTests
 
