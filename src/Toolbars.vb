@@ -198,13 +198,12 @@ Public Class Toolbars
         ''' </summary>
         Public Function RenderDropDowns(ByRef oDropDowns As DropDowns, ByVal sID As String, ByVal sFileLocationButtons As String) As String
             Dim DD As DropDown
-            Dim blnYes As Boolean = True
             Dim sbToolbar As New System.Text.StringBuilder()
             Dim bFirstTB As Boolean = True
 
             For Each TB As Toolbar In List
-                If TB.State = blnYes And TB.IsDropDown Then
-                    If bFirstTB = blnYes Then
+                If TB.State And TB.IsDropDown Then
+                    If bFirstTB Then
                         bFirstTB = False
                     Else
                         sbToolbar.Append(" " & "<img src=""" & sFileLocationButtons & "separator.gif" & """> ")
@@ -215,7 +214,7 @@ Public Class Toolbars
                         ' ends the search. A name with no match renders nothing.
                         For Each DD In oDropDowns
                             If DD.Name = sDD Then
-                                If DD.State = blnYes Then
+                                If DD.State Then
                                     sbToolbar.Append(oDropDowns.GetDropDownHTML(sDD, sID))
                                     Exit For
                                 Else
@@ -235,17 +234,15 @@ Public Class Toolbars
         ''' </summary>
         Public Function RenderDropDownsText(ByRef oDropDowns As DropDowns, ByVal sID As String, ByVal sFileLocationButtons As String) As String
             Dim DD As DropDown
-            Dim blnYes As Boolean = True
             Dim sbToolbar As New System.Text.StringBuilder()
-            Dim bFirstTB As Boolean = True
 
             For Each TB As Toolbar In List
-                If TB.State = blnYes And TB.IsDropDown Then
+                If TB.State And TB.IsDropDown Then
 
                     For Each sDD As String In TB.Items
                         For Each DD In oDropDowns
                             If DD.Name = sDD Then
-                                If DD.State = blnYes Then
+                                If DD.State Then
                                     sbToolbar.Append(oDropDowns.GetDropDownHTML(sDD, sID))
                                     Exit For
                                 Else
@@ -268,16 +265,14 @@ Public Class Toolbars
         ''' </summary>
         Public Function RenderButtonsText(ByRef oButtons As Buttons, ByVal sID As String) As String
             Dim BT As Button
-            Dim TurnTrue As Boolean = True
             Dim sbToolbar As New System.Text.StringBuilder()
-            Dim bFirstTB As Boolean = True
 
             For Each TB As Toolbar In List
-                If TB.State = TurnTrue And Not TB.IsDropDown Then
+                If TB.State And Not TB.IsDropDown Then
                     For Each sButton As String In TB.Items
                         For Each BT In oButtons
                             If BT.Name = sButton Then
-                                If BT.State = TurnTrue Then
+                                If BT.State Then
                                     sbToolbar.Append(oButtons.GetTextButtonHTML(sButton, sID))
                                     Exit For
                                 Else
@@ -297,14 +292,13 @@ Public Class Toolbars
         ''' </summary>
         Public Function RenderButtonsImage(ByRef oButtons As Buttons, ByVal sID As String, ByVal sFileLocationButtons As String, ByVal oBGColor As System.Drawing.Color) As String
             Dim BT As Button
-            Dim blnYes As Boolean = True
             Dim sbToolbar As New System.Text.StringBuilder()
             Dim bFirstTB As Boolean = True
 
             For Each TB As Toolbar In List
-                If TB.State = blnYes And Not TB.IsDropDown Then
+                If TB.State And Not TB.IsDropDown Then
 
-                    If bFirstTB = blnYes Then
+                    If bFirstTB Then
                         bFirstTB = False
                     Else
                         sbToolbar.Append(" " & "<img src=""" & sFileLocationButtons & "separator.gif" & """> ")
@@ -313,7 +307,7 @@ Public Class Toolbars
                     For Each sButton As String In TB.Items
                         For Each BT In oButtons
                             If BT.Name = sButton Then
-                                If BT.State = blnYes Then
+                                If BT.State Then
                                     sbToolbar.Append(oButtons.GetImageButtonHTML(sButton, sFileLocationButtons, sID, oBGColor))
                                     Exit For
                                 Else
@@ -331,14 +325,13 @@ Public Class Toolbars
         ''' keyed by control name.
         ''' </summary>
         Public Sub GetJavascript(ByRef oJSFunctions As Collections.Hashtable, ByRef oDropDowns As DropDowns, ByRef oButtons As Buttons)
-            Dim blnYes As Boolean = True
             For Each TB As Toolbar In List
-                If TB.State = blnYes Then
+                If TB.State Then
                     If TB.IsDropDown = True Then
                         For Each sDD As String In TB.Items
                             For Each DD As DropDown In oDropDowns
                                 If DD.Name = sDD Then
-                                    If DD.State = blnYes Then
+                                    If DD.State Then
                                         ' Entries already in the table are kept, so a control
                                         ' listed on several toolbars adds its script once.
                                         If Not oJSFunctions.ContainsKey(DD.Name) Then
@@ -355,7 +348,7 @@ Public Class Toolbars
                         For Each sButton As String In TB.Items
                             For Each BT As Button In oButtons
                                 If BT.Name = sButton Then
-                                    If BT.State = blnYes Then
+                                    If BT.State Then
                                         If Not oJSFunctions.ContainsKey(BT.Name) Then
                                             oJSFunctions.Add(BT.Name, BT.Javascript)
                                         End If
