@@ -147,12 +147,11 @@ Public Class Buttons
   ''' </summary>
   Public Function GetImageButtonHTML(ByVal sName As String, ByVal sImage As String, ByVal sID As String, ByVal oBGColor As System.Drawing.Color) As String
     Dim oButton As Button
-    Dim bState As Boolean = True
 
     For Each oButton In MyBase.List
       ' A button that is disabled renders exactly as an unknown name does: Nothing is returned,
       ' so the caller omits it.
-      If sName = oButton.Name And oButton.State = bState Then
+      If sName = oButton.Name And oButton.State Then
         ' ColorTranslator.ToHtml gives a named colour for known colours ("White") and a hex
         ' value otherwise ("#FF0000").
         Return "<img src='" & sImage & oButton.Image & "' alt='" & oButton.AlternateText & "' onClick='" & oButton.JSCall & "(""" & sID & "Editor"");' onmouseover='mouseOver(this)' onmouseout='mouseOut(this)' style='border: 1px solid " & System.Drawing.ColorTranslator.ToHtml(oBGColor) & "'> "
@@ -171,9 +170,8 @@ Public Class Buttons
   ''' </summary>
   Public Function GetTextButtonHTML(ByVal sName As String, ByVal sID As String) As String
     Dim oButton As Button
-    Dim bState As Boolean = True
     For Each oButton In MyBase.List
-      If sName = oButton.Name And oButton.State = bState Then
+      If sName = oButton.Name And oButton.State Then
         Return "<input type='button' value='" & oButton.AlternateText & "' onClick='" & oButton.JSCall & "(""" & sID & "Editor"");'> "
       End If
     Next
