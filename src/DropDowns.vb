@@ -74,11 +74,11 @@ Public Class DropDowns
 	Private Function GetStringArray(ByVal sName As String, ByVal iPosition As Integer) As String()
 		For Each oItem As DropDown In MyBase.List
 			If oItem.Name = sName Then
-				Dim aNames(oItem.Items.GetLength(1) - 1) As String
+				Dim aRow(oItem.Items.GetLength(1) - 1) As String
 				For iCount As Integer = 0 To oItem.Items.GetLength(1) - 1
-					aNames(iCount) = oItem.Items(iPosition, iCount)
+					aRow(iCount) = oItem.Items(iPosition, iCount)
 				Next
-				Return aNames
+				Return aRow
 			End If
 		Next
 		Return Nothing
@@ -108,22 +108,22 @@ Public Class DropDowns
 					' A longer array replaces Items with a new two-row array. The other row keeps
 					' its old entries and is padded with "". Setting 5 names on a 3-entry list
 					' leaves 3 old values and 2 empty ones.
-					Dim aItems2(1, aItems.Length - 1) As String
-					Dim iPosition2 As Integer
+					Dim aNewItems(1, aItems.Length - 1) As String
+					Dim iOtherPosition As Integer
 					If iPosition = 0 Then
-						iPosition2 = 1
+						iOtherPosition = 1
 					Else
-						iPosition2 = 0
+						iOtherPosition = 0
 					End If
 					For iCount As Integer = 0 To aItems.Length - 1
-						aItems2(iPosition, iCount) = aItems(iCount)
+						aNewItems(iPosition, iCount) = aItems(iCount)
 						If iCount > oItem.Items.GetLength(1) - 1 Then
-							aItems2(iPosition2, iCount) = ""
+							aNewItems(iOtherPosition, iCount) = ""
 						Else
-							aItems2(iPosition2, iCount) = oItem.Items(iPosition2, iCount)
+							aNewItems(iOtherPosition, iCount) = oItem.Items(iOtherPosition, iCount)
 						End If
 					Next
-					oItem.Items = aItems2
+					oItem.Items = aNewItems
 					Exit Sub
 				End If
 			End If
